@@ -335,7 +335,7 @@ Public Class Form1
                         _Pozycje_HA(i) = p
 
                         DGV.Rows(DGV.SelectedCells(0).RowIndex).Cells("Pole_Wlasne_3").Value = Magazyny
-                        DGV.CurrentCell = DGV.Rows(yy).Cells(xx)
+                        If DGV.CurrentCellAddress <> New Point(xx, yy) Then DGV.CurrentCell = DGV.Rows(yy).Cells(xx)
                         Exit For
                     End If
                 Next
@@ -391,7 +391,7 @@ Public Class Form1
                 End If
             Next
 
-            DGV.CurrentCell = DGV.Rows(yy).Cells(xx)
+            If DGV.CurrentCellAddress <> New Point(xx, yy) Then DGV.CurrentCell = DGV.Rows(yy).Cells(xx)
             DGV_Mag.ClearSelection()
         End If
 
