@@ -232,7 +232,7 @@ Public Class Form1
             ' The configured value is inserted as-is into IN (...), so it must be a
             ' comma-separated list such as "1,10". The customer counts as EU when no row comes
             ' back.
-            KntCzyUn = Tabela_Select("case when CDN.TraNag.TrN_Export in (" & SpisKntUnio & ") then 1 else 0 end as Typ", "CDN.TraNag INNER JOIN CDN.TraElem ON CDN.TraNag.TrN_TrNID = CDN.TraElem.TrE_TrNId", "(CDN.TraElem.TrE_TrEID = " & DGV.Rows(DGV.SelectedCells(0).RowIndex).Cells("Pole_Wlasne_1").Value & " )", "", False, 0)
+            KntCzyUn = Tabela_Select("case when CDN.TraNag.TrN_Export in (" & SpisKntUnio & ") then 1 else 0 end as Typ", "CDN.TraNag INNER JOIN CDN.TraElem ON CDN.TraNag.TrN_TrNID = CDN.TraElem.TrE_TrNId", "(CDN.TraElem.TrE_TrEID = " & DGV.Rows(DGV.SelectedCells(0).RowIndex).Cells("Pole_Wlasne_2").Value & " )", "", False, 0)
 
             Dim Czy_Unijny As Boolean = True
 
