@@ -24,6 +24,7 @@ Module Testy
                 Bledne += 1
                 Console.WriteLine("FAIL " & Test.Name & ": " & If(ex.InnerException, ex).Message)
             End Try
+            Directory.Delete(Dom, True)
         Next
         Console.WriteLine(Zdane & " passed, " & Bledne & " failed")
         Return If(Bledne = 0, 0, 1)
@@ -72,7 +73,9 @@ Module Testy
     End Sub
 
     Sub Test_Priorytety_Unijne_Tylko_Ze_Stanem()
-        Sprawdz(Uruchom("pokaz", "1"), {"MAG Magazyn główny;1 500.2500;1|Magazyn główny a;40.0000;2|Magazyn Plac;7.5000;3|Magazyn Zewnętrzny;3.0000;pomiń" & vbLf})
+        ' The first item is ranked on load by the EU order; the second, selected, by its stored list.
+        Sprawdz(Uruchom("pokaz:1", "1"), {"MAG Magazyn główny;1 500.2500;1|Magazyn główny a;40.0000;2|Magazyn Plac;7.5000;3|Magazyn Zewnętrzny;3.0000;pomiń" & vbLf,
+                 "WYBRANY Magazyn główny a;12.5000;1|Magazyn Plac;1 234.5678;2" & vbLf})
     End Sub
 
     Sub Test_Priorytety_Pozaunijne_Atrybut_Pierwszy()
@@ -148,6 +151,10 @@ Module Testy
                 Console.WriteLine("PRZYCISK " & Form1.Button_Zapisz.Text & "|" & Form1.Button_Zapisz.Enabled)
                 Console.WriteLine("MAG " & Pokaz_Mag())
                 Console.WriteLine("ILOSC " & DGV.Rows(0).Cells("Ilosc").FormattedValue)
+                If Krok.Contains(":") Then
+                    DGV.CurrentCell = DGV.Rows(Krok.Split(":")(1)).Cells("Pole_Wlasne_3")
+                    Console.WriteLine("WYBRANY " & Pokaz_Mag())
+                End If
             Case "zmien_priorytet"
                 ' The user types 1 for "Magazyn Plac", then empties the priority of "Magazyn główny a".
                 For Each Zmiana In {({"Magazyn Plac", "1"}), ({"Magazyn główny a", ""})}
