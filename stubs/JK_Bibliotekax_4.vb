@@ -218,13 +218,11 @@ Public Class JKDGV_Class
     Public Kolumny As Kolumny_Class
 
     ''' <summary>Creates the column settings when Kolumny is Nothing. Opcje are the grid's further
-    ''' controls and settings (edit check box, search, refresh button, row height, ...), which this
-    ''' stand-in does not use; the last one, when it is a list, is shown at once.</summary>
+    ''' controls, settings and list, which this stand-in does not use: Odswiez_DGV shows the list.</summary>
     Public Sub New(DGV As DataGridView, ByRef Kolumny As Kolumny_Class, ParamArray Opcje() As Object)
         Me.DGV = DGV
         If Kolumny Is Nothing Then Kolumny = New Kolumny_Class
         Me.Kolumny = Kolumny
-        If TypeOf Opcje.LastOrDefault Is IList Then Odswiez_DGV(Opcje.Last)
     End Sub
 
     Public Sub Odswiez_DGV(Lista As Object)
