@@ -87,7 +87,7 @@ Public Class Form1
         If Parametry.Count > 0 Then
             _TrnID = Parametry(0)
         Else
-            JK_Komunikat(1, 20, "", "||Nie podano parametru, przerywam pracę!", "", 1, "", 0, True, -1, DialogResult.OK, -1, "", 0, Nothing)
+            JK_Komunikat(_Tlo.Blad, _Ikona.Error_, "", "||Nie podano parametru, przerywam pracę!", "", 1, "", 0, True, -1, DialogResult.OK, -1, "", 0, Nothing)
             End
         End If
 
@@ -129,7 +129,7 @@ Public Class Form1
                 End If
             Catch ex As Exception
                 oo()
-                _Bledy_Obsluga_Komunikatow_Catch("Błąd generowania RO!", ex, 1, 20)
+                _Bledy_Obsluga_Komunikatow_Catch("Błąd generowania RO!", ex, _Tlo.Blad, _Ikona.Error_)
             End Try
 
             ' The button is disabled after any attempt, whether it succeeded or failed.
