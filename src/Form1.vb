@@ -13,7 +13,6 @@ Public Class Form1
     Inherits Form_Pusta
 
 
-    Dim Podmioty
     ''' <summary>
     ''' True until Form1_Load finishes, so SelectionChanged does nothing while the grid is being
     ''' filled.
@@ -271,7 +270,6 @@ Public Class Form1
             Kom = Tabela_WykonajPolecenie_ExecuteReader("SELECT    Mag_Nazwa , format(Dostepne, '# ### ##0" & _IleMiejscPoPrzecinku & "') as Dostepne from cdn.Magazyny   cross apply dbo.JK_DostepneMagTwr(getdate(), Mag_MagId, " & TwrId & ")   where Dostepne>0", False, 0)
             If Kom.Rows.Count > 0 Then
 
-                Dim Ile_Puste As Double = 0
                 For i = 0 To Kom.Rows.Count - 1
                     Dim rowIndex As Integer = DGV_Mag.Rows.Add(1)
                     DGV_Mag.Rows(rowIndex).Cells("DGV_Mag_Nazwa").Value = Kom.Rows(i)("Mag_Nazwa")

@@ -6,7 +6,6 @@ Imports JK_Bibliotekax_4.module_jk_progres
 Module JK_ImportVAT_XML
 
     Public _Pozycje_HA As List(Of Dokument_HA_Class.Pozycja_HA)
-    Public Licznik_Application_DoEvents As Integer = 0
 
     Public JKDGV As JKDGV_Class
     Public JK_Progres As New JK_Bibliotekax_4.JK_Progress
